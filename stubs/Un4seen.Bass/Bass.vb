@@ -129,18 +129,25 @@ Public NotInheritable Class Bass
         Return lastHandle
     End Function
 
+    ' The effect behind the handle when par is of its kind, else Nothing.
+    Private Shared Function EffectFor(handle As Integer, par As Object) As Effect
+        Dim fx As Effect = Nothing
+        If Effects.TryGetValue(handle, fx) AndAlso par IsNot Nothing AndAlso par.GetType() Is fx.Kind Then Return fx
+        Return Nothing
+    End Function
+
     ' The stored values are a copy, so later changes to the caller's object are not seen until it is sent again.
     Public Shared Function BASS_FXSetParameters(handle As Integer, par As Object) As Boolean
-        Dim fx As Effect = Nothing
-        If Not Effects.TryGetValue(handle, fx) OrElse par Is Nothing OrElse par.GetType() IsNot fx.Kind Then Return Fail(BASSError.BASS_ERROR_HANDLE)
+        Dim fx = EffectFor(handle, par)
+        If fx Is Nothing Then Return Fail(BASSError.BASS_ERROR_HANDLE)
         fx.Values = GetType(Object).GetMethod("MemberwiseClone", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(par, Nothing)
         Return Report("BASS_FXSetParameters fx " & handle & " " & Describe(fx.Values))
     End Function
 
     ' Copies the stored values into the caller's own object.
     Public Shared Function BASS_FXGetParameters(handle As Integer, par As Object) As Boolean
-        Dim fx As Effect = Nothing
-        If Not Effects.TryGetValue(handle, fx) OrElse fx.Values Is Nothing OrElse par Is Nothing OrElse par.GetType() IsNot fx.Kind Then Return Fail(BASSError.BASS_ERROR_HANDLE)
+        Dim fx = EffectFor(handle, par)
+        If fx Is Nothing OrElse fx.Values Is Nothing Then Return Fail(BASSError.BASS_ERROR_HANDLE)
         For Each field In fx.Kind.GetFields()
             field.SetValue(par, field.GetValue(fx.Values))
         Next
