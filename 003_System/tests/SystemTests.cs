@@ -106,6 +106,8 @@ public class DataCircleAndHelperTests
             Assert.Equal(new[] { 1, 2, 3, 1, 2, 3, 1 }, new[] { circle.GetNext(), circle.GetNext(), circle.GetNext(),
                 circle.GetNext(), circle.GetNext(), circle.GetNext(), circle.GetNext() });
         }
+        using (var circle = new DataCircle<int>(1, 1, 2))
+            Assert.Equal(new[] { 1, 1, 2, 1 }, new[] { circle.GetNext(), circle.GetNext(), circle.GetNext(), circle.GetNext() });
     }
 
     [Fact]

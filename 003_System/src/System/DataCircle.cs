@@ -19,7 +19,7 @@ namespace System
         }
 
         public DataCircle(T First, params T[] Furthers)
-            : this(System.Linq.Enumerable.Union(new T[] { First }, Furthers))
+            : this(System.Linq.Enumerable.Concat(new T[] { First }, Furthers))
         {
         }
 
