@@ -55,6 +55,15 @@ Public Class Mixerfrmvb
         Bass.BASS_FXSetParameters(_fxEQ(2), peq)
     End Sub
 
+    ' Takes the effects off the stream again, so the next opening puts on one set, not a second.
+    Private Sub Mixerfrmvb_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+        Bass.BASS_ChannelRemoveFX(EncoreBassingFormvb.mediaPlayer1, _fxChorusHandle)
+        Bass.BASS_ChannelRemoveFX(EncoreBassingFormvb.mediaPlayer1, _fxEchoHandle)
+        Bass.BASS_ChannelRemoveFX(EncoreBassingFormvb.mediaPlayer1, _fxEQ(0))
+        Bass.BASS_ChannelRemoveFX(EncoreBassingFormvb.mediaPlayer1, _fxEQ(1))
+        Bass.BASS_ChannelRemoveFX(EncoreBassingFormvb.mediaPlayer1, _fxEQ(2))
+    End Sub
+
     ''' <summary>
     ''' The slider's 0 to 100 maps straight onto the wet/dry percentage.
     ''' </summary>

@@ -75,13 +75,20 @@ Public Class PlayerTests
 
     <Fact>
     Public Sub MixerLoadPutsTheEffectsOnTheStream()
-        Dim mixer = OpenMixer(Start(_audioFile))
+        Dim main = Start(_audioFile)
+        Dim mixer = OpenMixer(main)
         Assert.NotNull(CType(mixer.Controls("PictureBox1"), PictureBox).Image)
         Assert.Equal(0.0F, Chorus(mixer).fWetDryMix)
         Assert.Equal(25.0F, Chorus(mixer).fDepth)
         Assert.Equal(0.0F, Echo(mixer).fWetDryMix)
         Assert.Equal({100.0F, 1000.0F, 8000.0F}, {0, 1, 2}.Select(Function(i) Band(mixer, i).fCenter))
         Assert.All({0, 1, 2}, Sub(i) Assert.Equal(18.0F, Band(mixer, i).fBandwidth))
+        ' Closing takes the effects off the stream, so opening again puts on one set, not a second.
+        mixer.Close()
+        Dim again = OpenMixer(main)
+        Assert.False(Bass.BASS_FXGetParameters(Handle(mixer, "_fxChorusHandle"), Chorus(again)))
+        Assert.False(Bass.BASS_FXGetParameters(Handle(mixer, "_fxEchoHandle"), Echo(again)))
+        Assert.All({0, 1, 2}, Sub(i) Assert.False(Bass.BASS_FXGetParameters(Handle(mixer, "_fxEQ")(i), Band(again, i))))
     End Sub
 
     <Fact>

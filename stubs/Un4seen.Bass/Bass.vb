@@ -55,6 +55,7 @@ End Class
 Public NotInheritable Class Bass
     Private Class Effect
         Public Kind As Type
+        Public Stream As Integer
         Public Values As Object
     End Class
 
@@ -124,9 +125,16 @@ Public NotInheritable Class Bass
     Public Shared Function BASS_ChannelSetFX(handle As Integer, type As BASSFXType, priority As Integer) As Integer
         If Not Streams.ContainsKey(handle) Then Fail(BASSError.BASS_ERROR_HANDLE) : Return 0
         lastHandle += 1
-        Effects(lastHandle) = New Effect With {.Kind = ParameterKinds(type)}
+        Effects(lastHandle) = New Effect With {.Kind = ParameterKinds(type), .Stream = handle}
         Report("BASS_ChannelSetFX stream " & handle & " " & type.ToString() & " priority=" & priority & " -> fx " & lastHandle)
         Return lastHandle
+    End Function
+
+    Public Shared Function BASS_ChannelRemoveFX(handle As Integer, fx As Integer) As Boolean
+        Dim effect As Effect = Nothing
+        If Not Effects.TryGetValue(fx, effect) OrElse effect.Stream <> handle Then Return Fail(BASSError.BASS_ERROR_HANDLE)
+        Effects.Remove(fx)
+        Return Report("BASS_ChannelRemoveFX stream " & handle & " fx " & fx)
     End Function
 
     ' The effect behind the handle when par is of its kind, else Nothing.
