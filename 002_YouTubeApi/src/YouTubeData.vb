@@ -40,11 +40,14 @@ Public Class YouTubeData
         ' A keyword of three characters or fewer, or Nothing, sends no request, and the function
         ' then returns Nothing.
         If Len(keyword) > 3 Then
-
-            Dim request As System.Net.HttpWebRequest = HttpWebRequest.Create("http://gdata.youtube.com/feeds/api/videos?q=" & keyword & "&orderby=relevance&start-index=" & startIndex)
-            Dim response As System.Net.HttpWebResponse = request.GetResponse()
-            Dim sr As StreamReader = New StreamReader(response.GetResponseStream())
-            XmlData(sr.ReadToEnd().ToString())
+            ' Each request fills a collection of its own, so earlier results are not returned again.
+            Collec = New Collection(Of YouTubeItems)
+            Dim request As System.Net.HttpWebRequest = HttpWebRequest.Create("http://gdata.youtube.com/feeds/api/videos?q=" & Uri.EscapeDataString(keyword) & "&orderby=relevance&start-index=" & startIndex)
+            Using response As System.Net.HttpWebResponse = request.GetResponse()
+                Using sr As StreamReader = New StreamReader(response.GetResponseStream())
+                    XmlData(sr.ReadToEnd().ToString())
+                End Using
+            End Using
 
             Return Collec
         Else

@@ -8,13 +8,16 @@ Public Class YouTubeDataTests
 
     <Fact>
     Public Sub SearchReturnsTheMatchingEntriesPageByPage()
-        Dim firstPage = New YouTubeData With {.keyword = "piano"}.createRequest()
+        Dim search As New YouTubeData With {.keyword = "piano"}
+        Dim firstPage = search.createRequest()
         Assert.Equal(25, firstPage.Count)
         Assert.Equal("jp1vRt-1fjO", firstPage(0).VideoID)
         Assert.Equal("Piano lesson 6: rhythm", firstPage(0).VideoTitle)
         Assert.Equal("2009-07-07T10:00:00.000Z", firstPage(0).published)
-        Dim nextPage = New YouTubeData With {.keyword = "piano", .startIndex = 26}.createRequest()
+        search.startIndex = 26
+        Dim nextPage = search.createRequest()
         Assert.Equal({"PtYgjmUhBel", "BKqFYY_kv5Z", "UMFxFkM_R5K"}, nextPage.Select(Function(item) item.VideoID))
+        Assert.Equal(25, firstPage.Count)
     End Sub
 
     <Fact>
