@@ -21,14 +21,14 @@ Public Class Mixerfrmvb
         'On using TrackBar1 -- Configure Chorus Effects        
         _fxChorusHandle = Bass.BASS_ChannelSetFX(EncoreBassingFormvb.mediaPlayer1, BASSFXType.BASS_FX_DX8_CHORUS, 1)
         _chorus.fWetDryMix = 0   ' 100 %wet = max effect 
-        TrackBar1.Value = CInt(0)
+        TrackBar1.Value = 0
         Bass.BASS_FXSetParameters(_fxChorusHandle, _chorus)
 
 
         'On using TrackBar2 -- Configure ECHO Effects
         _fxEchoHandle = Bass.BASS_ChannelSetFX(EncoreBassingFormvb.mediaPlayer1, BASSFXType.BASS_FX_DX8_ECHO, 2)
         _echo.fWetDryMix = 0
-        TrackBar2.Value = CInt(0)
+        TrackBar2.Value = 0
         Bass.BASS_FXSetParameters(_fxEchoHandle, _echo)
 
 
