@@ -11,7 +11,7 @@ Public Class YouTubeData
     Private _vid As String = ""
     Private _title As String = ""
     Private _keyword As String = ""
-    Private _duration As String = ""
+    Private _published As String = ""
     Private _index As Integer = 0
     Private Collec As New Collection(Of YouTubeItems)
 
@@ -45,7 +45,7 @@ Public Class YouTubeData
             Dim request As System.Net.HttpWebRequest = HttpWebRequest.Create("http://gdata.youtube.com/feeds/api/videos?q=" & Uri.EscapeDataString(keyword) & "&orderby=relevance&start-index=" & startIndex)
             Using response As System.Net.HttpWebResponse = request.GetResponse()
                 Using sr As StreamReader = New StreamReader(response.GetResponseStream())
-                    XmlData(sr.ReadToEnd().ToString())
+                    XmlData(sr.ReadToEnd())
                 End Using
             End Using
 
@@ -61,7 +61,6 @@ Public Class YouTubeData
         ' loading.
         xml1.XmlResolver = Nothing
         xml1.LoadXml(xml)
-        Dim xml2 As XmlNode = xml1.DocumentElement
         ' Matches by qualified name, so prefixed elements such as atom:entry would not be found.
         Dim videos As XmlNodeList = xml1.GetElementsByTagName("entry")
         Dim cn As XmlNode
@@ -81,8 +80,8 @@ Public Class YouTubeData
                     item.VideoTitle = _title
                 End If
                 If ccn.Name = "published" Then
-                    _duration = ccn.InnerText
-                    item.published = _duration
+                    _published = ccn.InnerText
+                    item.published = _published
                     ' An entry is added only when its published child is read. Entries without one
                     ' are left out.
                     Collec.Add(item)
@@ -97,7 +96,7 @@ End Class
 Public Class YouTubeItems
     Private _videoid As String = ""
     Private _videoTitle As String = ""
-    Private _duration As String = ""
+    Private _published As String = ""
 
     Public Property VideoID() As String
         Get
@@ -119,10 +118,10 @@ Public Class YouTubeItems
 
     Public Property published() As String
         Get
-            Return _duration
+            Return _published
         End Get
         Set(ByVal value As String)
-            _duration = value
+            _published = value
         End Set
     End Property
 End Class
