@@ -10,12 +10,12 @@ namespace System
     public class DataCircle<T> : IDisposable
     {
         private IEnumerable<T> _Enumerable;
-        private IEnumerator<T> _Enrt;
+        private IEnumerator<T> _Enumerator;
 
         public DataCircle(IEnumerable<T> Enumerable)
         {
             _Enumerable = Enumerable;
-            _Enrt = _Enumerable.GetEnumerator();
+            _Enumerator = _Enumerable.GetEnumerator();
         }
 
         public DataCircle(T First, params T[] Furthers)
@@ -25,18 +25,18 @@ namespace System
 
         public T GetNext()
         {
-            if (_Enrt.MoveNext())
+            if (_Enumerator.MoveNext())
             {
-                return _Enrt.Current;
+                return _Enumerator.Current;
             }
             else
             {
                 // The exhausted enumerator is released before a fresh one replaces it; an empty
                 // collection throws here on every call.
-                _Enrt.Dispose();
-                _Enrt = _Enumerable.GetEnumerator();
-                if (_Enrt.MoveNext())
-                    return _Enrt.Current;
+                _Enumerator.Dispose();
+                _Enumerator = _Enumerable.GetEnumerator();
+                if (_Enumerator.MoveNext())
+                    return _Enumerator.Current;
                 else
                     throw new Exception("Die dem DataCircle zugrunde liegende Auflistung ist leer!");
             }
@@ -46,14 +46,14 @@ namespace System
 
         protected virtual void Dispose(bool disposing)
         {
-            // After disposal _Enrt is null, so a later GetNext fails with a null reference.
-            if (!disposing || _Enrt == null)
+            // After disposal _Enumerator is null, so a later GetNext fails with a null reference.
+            if (!disposing || _Enumerator == null)
             {
                 return;
             }
 
-            _Enrt.Dispose();
-            _Enrt = null;
+            _Enumerator.Dispose();
+            _Enumerator = null;
         }
 
         public void Dispose()
