@@ -110,9 +110,9 @@ namespace System.Drawing
             for (i = 0; i <= 1; i++)
             {
                 // Bit 1 marks an X difference and bit 2 a Y difference.
-                if (!(this[i] == v2[i])) v2dir = v2dir | checked(i + 1);
+                if (!(this[i] == v2[i])) v2dir = v2dir | (i + 1);
             }
-            return checked(v2dir - 1);
+            return v2dir - 1;
         }
 
         public override string ToString()
